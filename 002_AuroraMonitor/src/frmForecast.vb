@@ -270,7 +270,7 @@ uscita:
 
                     ' Same colour scale as the 27-day table below. Change both together so the two
                     ' tables stay consistent.
-                    Select Case Val(s)
+                    Select Case Math.Round(Val(s))
 
                         Case Is <= 2
 

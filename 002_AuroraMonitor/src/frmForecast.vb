@@ -538,6 +538,8 @@ uscita:
 
     Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click
         If (MsgBox("Sicuro di voler chiudere l'Applicazione ?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes) Then
+            RemoveHandler MyBase.Closing, AddressOf frmForecast_Closing
+            NotifyIcon1.Visible = False
             System.Windows.Forms.Application.Exit()
         End If
     End Sub

@@ -63,8 +63,7 @@ Module Ui
         Return Not CBool(ready.GetValue(browser))
     End Function
 
-    Function Marker() As String
+    Sub Marker()
         File.WriteAllText(Page, "marker")
-        Return "marker"
-    End Function
+    End Sub
 End Module

@@ -44,7 +44,6 @@ Public Module AuroraMointor_modulo
         ReDim SkyCameras(lines.Length - 1)
         For Each s As String In lines
             fields = s.Split(";"c)
-            If fields.Length < 2 Then Continue For
             SkyCameras(N_of_SkyCameras).name = fields(0).Trim
             SkyCameras(N_of_SkyCameras).forecast = fields(1).Trim
             N_of_SkyCameras = N_of_SkyCameras + 1

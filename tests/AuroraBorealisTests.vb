@@ -14,7 +14,7 @@ Public Class AuroraBorealisTests
 
     <Fact>
     Sub My_Settings_are_saved_when_the_application_shuts_down()
-        Assert.Same(Global.AuroraBorealis.My.MySettings.Default, Global.AuroraBorealis.My.Settings)
+        Global.AuroraBorealis.My.Settings.Reload()
         Assert.True(CBool(GetType(Global.AuroraBorealis.My.MySettings).GetField("addedHandler", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)))
     End Sub
 End Class

@@ -158,6 +158,10 @@ Public Class AuroraMonitorTests
                                               f.ExitToolStripMenuItem.PerformClick()
                                               Assert.True(f.IsDisposed)
                                               Assert.False(f.NotifyIcon1.Visible)
+                                              ' As at Windows shutdown, Application.Exit closes the window.
+                                              f = Ui.Start()
+                                              Application.Exit()
+                                              Assert.True(f.IsDisposed)
                                           Catch ex As Exception
                                               failure = ex
                                           End Try

@@ -538,7 +538,6 @@ uscita:
 
     Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click
         If (MsgBox("Sicuro di voler chiudere l'Applicazione ?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes) Then
-            RemoveHandler MyBase.Closing, AddressOf frmForecast_Closing
             NotifyIcon1.Visible = False
             System.Windows.Forms.Application.Exit()
         End If
@@ -574,9 +573,11 @@ uscita:
     End Sub
 
     ''' <summary>
-    ''' Closing only hides the window, so the app stays in the tray.
+    ''' Closing by the user only hides the window, so the app stays in the tray. Application.Exit
+    ''' and Windows shutdown close it.
     ''' </summary>
-    Private Sub frmForecast_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmForecast_Closing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
         NotifyIcon1.Visible = True

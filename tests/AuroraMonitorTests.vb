@@ -58,6 +58,11 @@ Public Class AuroraMonitorTests
         Finally
             Directory.Delete(copy)
         End Try
+        ' A copy that is not the admin's does not publish.
+        isAdmin = False
+        f.AggiornaForecast(True)
+        Assert.Equal({"Aurora Forecast - Aggiornata"}, Ui.Balloons())
+        Assert.False(File.Exists(copy))
         Ui.Finish(f)
     End Sub
 

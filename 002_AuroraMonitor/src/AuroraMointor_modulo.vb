@@ -16,7 +16,10 @@ Public Module AuroraMointor_modulo
     Public ForecastsFile As String
     Public AuroraForecast27DURL As String
     Public AuroraForecast3DURL As String
+    ' The admin's copy publishes the page to the site, with the FTP account of App.config.
     Public isAdmin As Boolean
+    Public FtpUser As String
+    Public FtpPassword As String
     Public SkyCameras() As SkyCamera
     Public N_of_SkyCameras As Integer
     ' The sky camera records are the localities of SkyCameras.txt; CurrentIndex is the one in use.
@@ -32,6 +35,9 @@ Public Module AuroraMointor_modulo
         AuroraForecast27DURL = ConfigurationManager.AppSettings("AuroraForecast27DURL")
         AuroraForecast3DURL = ConfigurationManager.AppSettings("AuroraForecast3DURL")
         CurrentIndex = Val(ConfigurationManager.AppSettings("CurrentIndex"))
+        isAdmin = CBool(ConfigurationManager.AppSettings("isAdmin"))
+        FtpUser = ConfigurationManager.AppSettings("FtpUser")
+        FtpPassword = ConfigurationManager.AppSettings("FtpPassword")
     End Sub
 
     ''' <summary>

@@ -91,7 +91,6 @@ Public Class frmForecast
         ' it is there.
         If System.IO.File.Exists(fileData) Then
             MakeForecastHtml()
-            isAdmin = True
             If (isAdmin) Then
                 Try
                     ' The local web copy is made only when the folder exists, and it overwrites
@@ -102,7 +101,7 @@ Public Class frmForecast
 
                     Dim FTPrequest As FtpWebRequest = DirectCast(WebRequest.Create("ftp://ftp.aurora-site.example/aurora-site.example/aurora/AuroraForecast.html"), FtpWebRequest)
 
-                    FTPrequest.Credentials = New NetworkCredential("ftpuser@aurora-site.example", "<FTP_PASSWORD>")
+                    FTPrequest.Credentials = New NetworkCredential(FtpUser, FtpPassword)
                     FTPrequest.Method = WebRequestMethods.Ftp.UploadFile
                     Dim FTPs As Stream = FTPrequest.GetRequestStream
                     FTPs.Write(File.ReadAllBytes(ForecastsFile), 0, File.ReadAllBytes(ForecastsFile).Length)

@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 Imports AuroraMonitor
 ''' <summary>
 ''' The jobs of AuroraMonitor, run against the stand-ins of stubs/ (stubs/start). App.config points
-''' the NOAA settings at the NOAA stand-in and sets CurrentIndex to 4, Reykjavik.
+''' the NOAA settings at the NOAA stand-in and sets CurrentIndex to 0, Abisko, the first locality.
 ''' </summary>
 Public Class AuroraMonitorTests
 
@@ -13,7 +13,7 @@ Public Class AuroraMonitorTests
         Ui.Pump(1.5)
         Dim names = File.ReadAllLines(Application.StartupPath + "/SkyCameras.txt").Select(Function(l) l.Split(";"c)(0))
         Assert.Equal(names, f.ComboBox1.Items.Cast(Of String)())
-        Assert.Equal("Reykjavik", f.ComboBox1.SelectedItem)
+        Assert.Equal("Abisko", f.ComboBox1.SelectedItem)
         Assert.False(f.Visible)
         Assert.True(f.NotifyIcon1.Visible)
         Ui.Finish(f)

@@ -31,6 +31,7 @@ Public Class frmForecast
         InitApp()
         GetSkyCameras()
         ComboBox1.Items.Clear()
+        LocalityIndex = -1
         For i = 0 To N_of_SkyCameras - 1
             ComboBox1.Items.Add(SkyCameras(i).name)
             If (SkyCameras(i).name = recCameras(CurrentIndex).name) Then
@@ -40,9 +41,8 @@ Public Class frmForecast
 
 
         PerformZoom(75)
-        ' No match leaves the index at 0, and it is then forced to 1, so item 0 is never chosen at
-        ' startup. The list needs at least two items.
-        If LocalityIndex = 0 Then LocalityIndex = 1
+        ' No match leaves the index at -1, and it is then set to 1. The list needs at least two items.
+        If LocalityIndex = -1 Then LocalityIndex = 1
         ' This raises SelectedIndexChanged while appReady is False, so the weather page is not
         ' loaded yet.
         ComboBox1.SelectedIndex = LocalityIndex

@@ -472,7 +472,8 @@ uscita:
         Timer2.Enabled = False
         AggiornaForecast()
         ' From here on a change of locality navigates WebBrowser2. Before the first update,
-        ' selections only store the index.
+        ' selections only store the index, and the first update shows the locality chosen.
+        If Not appReady Then WebBrowser2.Navigate(SkyCameras(LocalityIndex).forecast)
         appReady = True
         Timer2.Interval = 3600000
         Timer2.Enabled = True

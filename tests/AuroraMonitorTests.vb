@@ -93,6 +93,12 @@ Public Class AuroraMonitorTests
         AuroraForecast3DURL = "http://127.0.0.1:8089/missing.txt"
         f.AggiornaForecast(True)
         Assert.Contains("NOAA Kp index breakdown Nov 01-Nov 03", File.ReadAllText(Ui.Page))
+        ' Without a 27-day outlook the page is kept.
+        File.Delete(AuroraDir + "27Dforecast.txt")
+        AuroraForecast27DURL = "http://127.0.0.1:8089/missing.txt"
+        Ui.Marker()
+        f.AggiornaForecast(True)
+        Assert.Equal("marker", File.ReadAllText(Ui.Page))
         Ui.Finish(f)
     End Sub
 

@@ -87,9 +87,8 @@ Public Class frmForecast
         DownloadFile(AuroraForecast27DURL, fileData)
         fileData = AuroraDir + "3Dforecast.txt"
         DownloadFile(AuroraForecast3DURL, fileData)
-        ' Only the 3-day file is checked. MakeForecastHtml also opens the 27-day file and assumes
-        ' it is there.
-        If System.IO.File.Exists(fileData) Then
+        ' MakeForecastHtml opens both files, so the page is rebuilt only when both are there.
+        If System.IO.File.Exists(fileData) AndAlso System.IO.File.Exists(AuroraDir + "27Dforecast.txt") Then
             MakeForecastHtml()
             If (isAdmin) Then
                 Try

@@ -2,9 +2,7 @@ Imports System.Net
 Imports System.IO
 Public Class frmForecast
     Dim LocalityIndex As Integer
-    Dim InitialZoom As Integer = 100
     Dim wb1Ready As Boolean
-    Dim wb2Ready As Boolean
     Dim buf As String
     Dim appReady As Boolean
     ''' <summary>
@@ -67,9 +65,7 @@ Public Class frmForecast
 
         Dim dd As DateTime = DateTime.Now
         Dim diff As Long
-        Dim today As String
         Dim fileData As String
-        today = dd.Year.ToString + dd.Month.ToString + dd.Day.ToString
         ForecastsFile = AuroraDir + "AuroraForecast.html"
         ' Without force, a page written within the last 6 hours is reused and nothing is
         ' downloaded or published.
@@ -178,29 +174,19 @@ uscita:
         HtmlHeader = HtmlHeader & "<body class='body'>" & vbCrLf
         HtmlHeader = HtmlHeader & "<p class='titolo-piccolo' align='center'>Updated :<strong>" & DateTime.Now.ToLocalTime() & "</strong> with AuroraBorealis by Skywatcher</p>" & vbCrLf
 
-        Dim fileData As String
-        Dim fileData27 As String
         Dim Tabella As String
         Dim Riga As String
-        Dim strtime As String
         Dim strNoaa As String
         Dim StrForecastPlot As String
 
         Dim strKp As String
-        Dim strMetro As String
-        Dim strData As String
-        Dim strMedia As String
-        Dim strData1 As String
-        Dim strMedia1 As String
 
         Dim PianoTabella As String
         Dim colore As String
-        Dim valore As String
         Dim intensitypiano As String
         Dim intensitycitta As String
 
         Dim s As String
-        Dim i As Integer
         Dim j As Integer
 
         Dim k As Integer
@@ -214,7 +200,6 @@ uscita:
         Tabella = Tabella & "<td width='%2' bgcolor='%3'>&nbsp;</td>" & vbCrLf
         Tabella = Tabella & "<td width='21' class='kp'>%4</td>" & vbCrLf
         Tabella = Tabella & "</tr></table>" & vbCrLf
-        strtime = ""
         strNoaa = ""
 
         sw.WriteLine(HtmlHeader + vbCrLf)
@@ -446,7 +431,6 @@ uscita:
 
     Private Sub TabControl1_TabIndexChanged(sender As Object, e As EventArgs) Handles TabControl1.TabIndexChanged
 
-        Dim i As Integer = TabControl1.TabIndex
     End Sub
 
     Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged

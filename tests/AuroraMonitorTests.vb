@@ -106,7 +106,7 @@ Public Class AuroraMonitorTests
     Sub Mostra_Forecast_and_a_double_click_on_the_tray_icon_show_the_page()
         Dim f = Ui.Start()
         f.Hide()
-        Assert.True(Ui.Navigates(f.WebBrowser1, AddressOf f.MostraFoeracstToolStripMenuItem.PerformClick))
+        Assert.True(Ui.Navigates(f.WebBrowser1, AddressOf f.MostraForecastToolStripMenuItem.PerformClick))
         Assert.True(f.Visible)
         f.Hide()
         Dim doubleClick = GetType(NotifyIcon).GetMethod("OnMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance)

@@ -29,7 +29,7 @@ Partial Class frmForecast
         Me.WebBrowser1 = New System.Windows.Forms.WebBrowser()
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
-        Me.MostraFoeracstToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MostraForecastToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
         Me.AuroraBorealisToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -81,7 +81,7 @@ Partial Class frmForecast
         '
         'ContextMenuStrip1
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripSeparator3, Me.MostraFoeracstToolStripMenuItem, Me.ToolStripMenuItem1, Me.ToolStripSeparator2, Me.AuroraBorealisToolStripMenuItem, Me.ToolStripSeparator1, Me.ExitToolStripMenuItem})
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripSeparator3, Me.MostraForecastToolStripMenuItem, Me.ToolStripMenuItem1, Me.ToolStripSeparator2, Me.AuroraBorealisToolStripMenuItem, Me.ToolStripSeparator1, Me.ExitToolStripMenuItem})
         Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
         Me.ContextMenuStrip1.Size = New System.Drawing.Size(159, 110)
         '
@@ -90,11 +90,11 @@ Partial Class frmForecast
         Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
         Me.ToolStripSeparator3.Size = New System.Drawing.Size(155, 6)
         '
-        'MostraFoeracstToolStripMenuItem
+        'MostraForecastToolStripMenuItem
         '
-        Me.MostraFoeracstToolStripMenuItem.Name = "MostraFoeracstToolStripMenuItem"
-        Me.MostraFoeracstToolStripMenuItem.Size = New System.Drawing.Size(158, 22)
-        Me.MostraFoeracstToolStripMenuItem.Text = "Mostra Forecast"
+        Me.MostraForecastToolStripMenuItem.Name = "MostraForecastToolStripMenuItem"
+        Me.MostraForecastToolStripMenuItem.Size = New System.Drawing.Size(158, 22)
+        Me.MostraForecastToolStripMenuItem.Text = "Mostra Forecast"
         '
         'ToolStripMenuItem1
         '
@@ -208,7 +208,7 @@ Partial Class frmForecast
     Friend WithEvents Timer2 As Timer
     Friend WithEvents NotifyIcon1 As NotifyIcon
     Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
-    Friend WithEvents MostraFoeracstToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MostraForecastToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents AuroraBorealisToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
     Friend WithEvents ToolStripSeparator1 As ToolStripSeparator

@@ -514,7 +514,7 @@ uscita:
         WebBrowser1.Navigate(AuroraMointor_modulo.ForecastsFile)
     End Sub
 
-    Private Sub MostraForecastToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MostraFoeracstToolStripMenuItem.Click
+    Private Sub MostraForecastToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MostraForecastToolStripMenuItem.Click
         Me.Show()
         WebBrowser1.Navigate(AuroraMointor_modulo.ForecastsFile)
     End Sub

@@ -192,7 +192,7 @@ uscita:
         Dim k As Integer
 
         Dim sw As StreamWriter = New StreamWriter(ForecastsFile)
-        Dim sw1 As StreamReader = New StreamReader(AuroraDir + "3Dforecast.txt")
+        Dim sr3D As StreamReader = New StreamReader(AuroraDir + "3Dforecast.txt")
         ' Row template for the 27-day table: %1 date, %2 bar width, %3 bar colour, %4 value.
         Tabella = "<table border = '0'  >" & vbCrLf
         Tabella = Tabella & " <tr>" & vbCrLf
@@ -209,13 +209,13 @@ uscita:
         ' Skips lines up to the one starting with "NOAA Kp". If it is never found, ReadLine
         ' returns Nothing and IndexOf throws.
         Do
-            strNoaa = sw1.ReadLine
+            strNoaa = sr3D.ReadLine
 
         Loop Until strNoaa.IndexOf("NOAA Kp") = 0
         Riga = Riga + strNoaa + "</p>" + vbCrLf
         sw.WriteLine(Riga)
         Do
-            strNoaa = sw1.ReadLine
+            strNoaa = sr3D.ReadLine
         Loop While strNoaa.Trim = ""
 
         sw.WriteLine("<table  >" + vbCrLf)
@@ -239,7 +239,7 @@ uscita:
         ' Reads exactly eight rows, one per three-hour slot of the day. The first token is the
         ' slot label and the rest are the Kp values for each day.
         For k = 1 To 8
-            strNoaa = sw1.ReadLine
+            strNoaa = sr3D.ReadLine
             strNoaa.Replace(" (G", "(G")
             mSplitString = strNoaa.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
             sw.WriteLine("<td Class='date'> " + mSplitString(0) + "</td>" + vbCrLf)
@@ -291,12 +291,12 @@ uscita:
         sw.WriteLine("</table>" + vbCrLf)
         Dim Adesso As DateTime = DateTime.Now
         Dim Adesso1 As DateTime = Adesso.ToLocalTime
-        Dim strxx As Long
+        Dim UToffset As Long
         ' Hours from local time to UT. For example, at UTC+1 local 13:00 is 12:00 UT, so this is
         ' -1 and the page shows "Local Time -1h".
-        strxx = DateDiff(DateInterval.Hour, Adesso1, Adesso.ToUniversalTime)
+        UToffset = DateDiff(DateInterval.Hour, Adesso1, Adesso.ToUniversalTime)
 
-        sw.WriteLine("<p Class='date'> <strong>UT</strong> (Universal Time) = Local Time <strong>" + strxx.ToString + "h</strong></p>")
+        sw.WriteLine("<p Class='date'> <strong>UT</strong> (Universal Time) = Local Time <strong>" + UToffset.ToString + "h</strong></p>")
         sw.WriteLine("</td>")
         ' This image is fetched by the browser each time the page is viewed; it is not downloaded
         ' with the forecast files.
@@ -313,15 +313,15 @@ uscita:
         sw.WriteLine("</div></table>")
 
         sw.WriteLine("<p class='date'>&nbsp;</p>")
-        sw1.Close()
-        Dim sw27 As StreamReader = New StreamReader(AuroraDir + "27Dforecast.txt")
+        sr3D.Close()
+        Dim sr27D As StreamReader = New StreamReader(AuroraDir + "27Dforecast.txt")
         ' The match needs this exact spacing after "#". The next line is the issue line, and
         ' Substring(1) drops its leading "#".
         Do
-            strNoaa = sw27.ReadLine
+            strNoaa = sr27D.ReadLine
         Loop Until strNoaa.IndexOf("#      27-day") = 0
 
-        strNoaa = sw27.ReadLine
+        strNoaa = sr27D.ReadLine
         Riga = Trim(strNoaa.Substring(1))
 
         sw.WriteLine("<table width = '758' style='text-align:center;'>")
@@ -334,13 +334,13 @@ uscita:
         sw.WriteLine("</table>")
 
         Do
-            strNoaa = sw27.ReadLine
+            strNoaa = sr27D.ReadLine
         Loop Until strNoaa.IndexOf("#  Date") = 0
 
         ' ReadLine returns Nothing at end of file, and Nothing compares equal to vbNullString, so
         ' a blank line also ends the 27-day table.
         Do
-            strNoaa = sw27.ReadLine
+            strNoaa = sr27D.ReadLine
 
             If strNoaa = vbNullString Then Exit Do
             mSplitString = strNoaa.Split(" ")
@@ -401,7 +401,7 @@ uscita:
         StrPaginaAurora = StrPaginaAurora & "<p Class='titolo-piccolo1'><a href='ftp://ftp.swpc.noaa.gov/pub/weekly/27DO.txt' target='_blank'>27days - Forecast</a> ( Updated weekly )</p>" & vbCrLf
         sw.WriteLine(StrPaginaAurora)
 
-        sw27.Close()
+        sr27D.Close()
         sw.WriteLine("<p Class='kp'>&nbsp;</p>")
         sw.WriteLine("</body>")
         sw.WriteLine("</html>")

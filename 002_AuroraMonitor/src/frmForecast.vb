@@ -415,7 +415,7 @@ uscita:
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim s As String
-        IO.File.Delete(AuroraMointor_modulo.ForecastsFile)
+        IO.File.Delete(AuroraMonitor_modulo.ForecastsFile)
         s = Me.Text
         Dim c = Me.Cursor
         Me.Text = s & " .. Updating Aurora Foecast .."
@@ -423,7 +423,7 @@ uscita:
 
 
         AggiornaForecast()
-        WebBrowser1.Navigate(AuroraMointor_modulo.ForecastsFile)
+        WebBrowser1.Navigate(AuroraMonitor_modulo.ForecastsFile)
         Me.Text = s
         Me.Cursor = c
     End Sub
@@ -436,7 +436,7 @@ uscita:
     Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
 
         LocalityIndex = ComboBox1.SelectedIndex
-        Dim FileHTML As String = AuroraMointor_modulo.SkyCameras(LocalityIndex).forecast
+        Dim FileHTML As String = AuroraMonitor_modulo.SkyCameras(LocalityIndex).forecast
         If appReady Then WebBrowser2.Navigate(FileHTML)
 
     End Sub
@@ -511,12 +511,12 @@ uscita:
 
     Private Sub NotifyIcon1_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles NotifyIcon1.MouseDoubleClick
         Me.Show()
-        WebBrowser1.Navigate(AuroraMointor_modulo.ForecastsFile)
+        WebBrowser1.Navigate(AuroraMonitor_modulo.ForecastsFile)
     End Sub
 
     Private Sub MostraForecastToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MostraForecastToolStripMenuItem.Click
         Me.Show()
-        WebBrowser1.Navigate(AuroraMointor_modulo.ForecastsFile)
+        WebBrowser1.Navigate(AuroraMonitor_modulo.ForecastsFile)
     End Sub
 
     Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click

@@ -1,7 +1,7 @@
 Imports System.Configuration
 Imports System.IO
 Imports System.Net
-Public Module AuroraMointor_modulo
+Public Module AuroraMonitor_modulo
     Public Structure SkyCamera
         Dim name As String
         Dim forecast As String
